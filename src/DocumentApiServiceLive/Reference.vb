@@ -32,6 +32,36 @@ Namespace DocumentApiServiceLive
     End Class
     
     ''' <summary>
+    ''' Elements are written in Order sequence: xmlSearchRequest, username, password.
+    ''' </summary>
+    <System.Runtime.Serialization.DataContractAttribute(Namespace:="http://tempuri.org/"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)>  _
+    Public Class GetDocumentsRequestBody
+        
+        <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false, Order:=0)>  _
+        Public xmlSearchRequest As String
+        
+        <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false, Order:=1)>  _
+        Public username As String
+        
+        <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false, Order:=2)>  _
+        Public password As String
+        
+        Public Sub New()
+            MyBase.New
+        End Sub
+        
+        Public Sub New(ByVal xmlSearchRequest As String, ByVal username As String, ByVal password As String)
+            MyBase.New
+            Me.xmlSearchRequest = xmlSearchRequest
+            Me.username = username
+            Me.password = password
+        End Sub
+    End Class
+    
+    ''' <summary>
     ''' Reply message for a document search. The result is read from Body.
     ''' </summary>
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false),  _
@@ -54,6 +84,28 @@ Namespace DocumentApiServiceLive
     End Class
     
     ''' <summary>
+    ''' Body of the search reply. The matching documents come back as one string.
+    ''' </summary>
+    <System.Runtime.Serialization.DataContractAttribute(Namespace:="http://tempuri.org/"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)>  _
+    Public Class GetDocumentsResponseBody
+        
+        <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false, Order:=0)>  _
+        Public GetDocumentsResult As String
+        
+        Public Sub New()
+            MyBase.New
+        End Sub
+        
+        Public Sub New(ByVal GetDocumentsResult As String)
+            MyBase.New
+            Me.GetDocumentsResult = GetDocumentsResult
+        End Sub
+    End Class
+    
+    ''' <summary>
     ''' Request message for fetching one document by its internal id.
     ''' </summary>
     <System.ServiceModel.MessageContractAttribute(IsWrapped:=false),  _
@@ -72,6 +124,40 @@ Namespace DocumentApiServiceLive
         Public Sub New(ByVal Body As GetDocumentRequestBody)
             MyBase.New
             Me.Body = Body
+        End Sub
+    End Class
+    
+    ''' <summary>
+    ''' Elements are written in Order sequence: internalId, username, password, returnImage.
+    ''' </summary>
+    <System.Runtime.Serialization.DataContractAttribute(Namespace:="http://tempuri.org/"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)>  _
+    Public Class GetDocumentRequestBody
+        
+        <System.Runtime.Serialization.DataMemberAttribute(Order:=0)>  _
+        Public internalId As Integer
+        
+        <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false, Order:=1)>  _
+        Public username As String
+        
+        <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false, Order:=2)>  _
+        Public password As String
+        
+        <System.Runtime.Serialization.DataMemberAttribute(Order:=3)>  _
+        Public returnImage As Boolean
+        
+        Public Sub New()
+            MyBase.New
+        End Sub
+        
+        Public Sub New(ByVal internalId As Integer, ByVal username As String, ByVal password As String, ByVal returnImage As Boolean)
+            MyBase.New
+            Me.internalId = internalId
+            Me.username = username
+            Me.password = password
+            Me.returnImage = returnImage
         End Sub
     End Class
     
@@ -207,6 +293,28 @@ Namespace DocumentApiServiceLive
         Public Sub New(ByVal Body As GetDocumentsByExternalIdResponseBody)
             MyBase.New
             Me.Body = Body
+        End Sub
+    End Class
+    
+    ''' <summary>
+    ''' Body of the external-id reply. Every matching document comes back in the one string.
+    ''' </summary>
+    <System.Runtime.Serialization.DataContractAttribute(Namespace:="http://tempuri.org/"),  _
+     System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ComponentModel.EditorBrowsableAttribute(System.ComponentModel.EditorBrowsableState.Advanced)>  _
+    Public Class GetDocumentsByExternalIdResponseBody
+        
+        <System.Runtime.Serialization.DataMemberAttribute(EmitDefaultValue:=false, Order:=0)>  _
+        Public GetDocumentsByExternalIdResult As String
+        
+        Public Sub New()
+            MyBase.New
+        End Sub
+        
+        Public Sub New(ByVal GetDocumentsByExternalIdResult As String)
+            MyBase.New
+            Me.GetDocumentsByExternalIdResult = GetDocumentsByExternalIdResult
         End Sub
     End Class
     
