@@ -77,14 +77,16 @@ Public Class DocumentService
         If parameter("username") <> _username OrElse parameter("password") <> _password Then
             Throw New UnauthorizedAccessException("Invalid username or password.")
         End If
-        Dim documents As IEnumerable(Of XElement) = Directory.GetFiles(_folder, "*.xml").Select(Function(file) XElement.Load(file))
+        Dim documents As IEnumerable(Of XElement) = Directory.GetFiles(_folder, "*.xml").Select(Function(file) XElement.Load(file)).ToList()
         Select Case operation.Name.LocalName
             Case "GetDocument"
                 Dim document As XElement = FindDocument(documents, parameter("internalId"))
                 Return WithImage(document, CBool(parameter("returnImage"))).ToString(SaveOptions.DisableFormatting)
             Case "GetDocumentsByExternalId"
-                Dim matches = documents.Where(Function(document) document.Element("ExternalId")?.Value = parameter("externalId"))
-                Return ListOf(matches.Select(Function(document) WithImage(document, CBool(parameter("returnImages")))))
+                Dim externalId As String = parameter("externalId")
+                Dim returnImages As Boolean = CBool(parameter("returnImages"))
+                Dim matches = documents.Where(Function(document) document.Element("ExternalId")?.Value = externalId)
+                Return ListOf(matches.Select(Function(document) WithImage(document, returnImages)))
             Case "GetDocuments"
                 Dim search As XElement = XElement.Parse(parameter("xmlSearchRequest"))
                 Return ListOf(documents.Where(Function(document) search.Elements().All(Function(field) document.Element(field.Name.LocalName)?.Value = field.Value)))
