@@ -63,9 +63,13 @@ Public Class DocumentService
             End Try
             context.Response.ContentType = "text/xml; charset=utf-8"
             Dim envelope As New XElement(Soap + "Envelope", New XAttribute(XNamespace.Xmlns + "s", Soap.NamespaceName), New XElement(Soap + "Body", reply))
-            Using writer As New StreamWriter(context.Response.OutputStream, New Text.UTF8Encoding(False))
-                envelope.Save(writer, SaveOptions.DisableFormatting)
-            End Using
+            Try
+                Using writer As New StreamWriter(context.Response.OutputStream, New Text.UTF8Encoding(False))
+                    envelope.Save(writer, SaveOptions.DisableFormatting)
+                End Using
+            Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is HttpListenerException
+                ' The caller gave up before its reply; the service goes on with the next call.
+            End Try
         Loop
     End Sub
 
