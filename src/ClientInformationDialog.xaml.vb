@@ -39,7 +39,7 @@ Public Class ClientInformationDialog
         End If
     End Sub
 
-    Private Sub SubmissionInformationDialog_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub ClientInformationDialog_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.Key
             Case Key.Enter
                 Me.Close()
