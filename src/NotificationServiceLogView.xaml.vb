@@ -1,7 +1,6 @@
 Imports BrateNoNotificationModule
 Imports System.Windows.Threading
 Imports BrateNoNotificationClient
-Imports CalroDor.ClientInformation
 
 Public Class NotificationServiceLogView
 
