@@ -25,7 +25,7 @@ Public Class SendNotificationWindow
         _notificationServerAddress = serverAddress
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As Windows.RoutedEventArgs) Handles Button1.Click
+    Private Sub SendButton_Click(sender As Object, e As Windows.RoutedEventArgs) Handles SendButton.Click
         Send()
         ' If Send throws, Close is skipped and the window stays open.
         Me.Close()
@@ -44,7 +44,7 @@ Public Class SendNotificationWindow
         Dim eRecordPackage As ERecordNotificationPackage = CType(DataContext, ERecordNotificationPackage)
         ' Entries failing Integer.TryParse are dropped silently; e.g. " 12,7,x,,99999999999" gives
         ' [12, 7], and empty text gives an empty list.
-        Dim userIdStrings() As String = TextBox5.Text.Split(",")
+        Dim userIdStrings() As String = RelatedUserIdsTextBox.Text.Split(",")
 
         Dim userIds As New List(Of Integer)
 
