@@ -1,7 +1,7 @@
 Imports CalroDor.ViewModel
 
 ''' <summary>
-''' The settings dialogs' job, through their view models: a dialog whose boxes were focused reports
+''' The settings dialogs, through their view models: a dialog whose boxes were focused reports
 ''' its information once when it closes; one left alone reports nothing.
 ''' </summary>
 Public Class SettingsDialogTests
