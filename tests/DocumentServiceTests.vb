@@ -94,9 +94,9 @@ Public Class DocumentServiceTests
     Public Sub ServiceGoesOnAnsweringAfterACallerGivesUpBeforeItsReply()
         Dim body = "<s:Envelope xmlns:s=""http://schemas.xmlsoap.org/soap/envelope/""><s:Body><GetDocument xmlns=""http://tempuri.org/""><internalId>1</internalId><username>clerk</username><password>secret</password><returnImage>true</returnImage></GetDocument></s:Body></s:Envelope>"
         Dim service As New Uri(DocumentServiceFixture.Address)
+        Dim request = Text.Encoding.UTF8.GetBytes("POST " & service.AbsolutePath & " HTTP/1.1" & vbCrLf & "Host: " & service.Host & vbCrLf & "Content-Type: text/xml" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf & body)
         For attempt = 1 To 5
             Using caller As New Net.Sockets.TcpClient(service.Host, service.Port) With {.LingerState = New Net.Sockets.LingerOption(True, 0)}
-                Dim request = Text.Encoding.UTF8.GetBytes("POST " & service.AbsolutePath & " HTTP/1.1" & vbCrLf & "Host: " & service.Host & vbCrLf & "Content-Type: text/xml" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf & body)
                 caller.GetStream().Write(request, 0, request.Length)
             End Using
             Threading.Thread.Sleep(50)
